@@ -6,8 +6,9 @@ Module ModPublic
     Public lstSettingFiles As String = lstProgramData & "\" & lstDirectoryName
 
     Public Sub Error_Handler_File(ByVal Form_Name As String, ByVal Error_Message As String)
-        ' Appends to Log.txt and creates the file if missing, but the AutoReboot folder must
-        ' already exist or this throws.
+        ' Appends to Log.txt, creating the AutoReboot folder and the file if missing: a test mail
+        ' can fail before the first save has made the folder.
+        Directory.CreateDirectory(lstSettingFiles)
         Dim sw As New StreamWriter(lstSettingFiles & "\Log" & ".txt", True)
         sw.WriteLine("Exception List For Auto Periodic Shutdown")
         sw.WriteLine("")
