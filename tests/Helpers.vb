@@ -75,7 +75,7 @@ Module Helpers
     End Function
 
     ''' <summary>
-    ''' The mails received for the address, as the SMTP server keeps them.
+    ''' The mails received for the address, their base64 bodies decoded.
     ''' </summary>
     Public Function MailsTo(ByVal address As String) As List(Of String)
         Dim mails As New List(Of String)
@@ -83,6 +83,10 @@ Module Helpers
         If IO.Directory.Exists(folder) Then
             For Each file As String In IO.Directory.GetFiles(folder)
                 Dim mail As String = IO.File.ReadAllText(file)
+                Dim parts() As String = mail.Split({vbLf & vbLf}, 2, StringSplitOptions.None)
+                If parts(0).Contains("Content-Transfer-Encoding: base64") Then
+                    mail = parts(0) & vbLf & vbLf & Text.Encoding.UTF8.GetString(Convert.FromBase64String(parts(1)))
+                End If
                 If mail.Contains(address) Then mails.Add(mail)
             Next
         End If

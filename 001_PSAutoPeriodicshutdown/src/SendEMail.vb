@@ -146,6 +146,9 @@ Public Class SendEMail
 
                 objMailMessage.Body = strText
                 objMailMessage.IsBodyHtml = True
+                ' UTF-8 is sent as base64, which keeps each line of the one-line HTML body within
+                ' SMTP's limit of 1000 characters.
+                objMailMessage.BodyEncoding = System.Text.Encoding.UTF8
 
                 Dim SmtpMail As SmtpClient
                 'Set SMTP mail transport
@@ -266,6 +269,7 @@ Public Class SendEMail
 
                 objMailMessage.Body = strText
                 objMailMessage.IsBodyHtml = True
+                objMailMessage.BodyEncoding = System.Text.Encoding.UTF8
 
                 Dim SmtpMail As SmtpClient
                 'Set SMTP mail transport
