@@ -1,6 +1,6 @@
 ' Stand-in for the framework's System.Management (WMI), whose Mono build throws
 ' NotImplementedException. It holds only what SendEMail calls, and answers a Win32_NTLogEvent
-' query from NTLogEvent.xml beside the program: one row an event, with Logfile, Type,
+' query from NTLogEvent.xml beside the program (and this library): one row an event, with Logfile, Type,
 ' TimeGenerated (DMTF), SourceName, CategoryString, EventCode, Message and User.
 
 ''' <summary>
@@ -19,7 +19,7 @@ Public Class ManagementObjectSearcher
             Throw New ManagementException("Invalid query: " & _query)
         End If
         Dim found As New List(Of ManagementObject)
-        Dim strFile As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "NTLogEvent.xml")
+        Dim strFile As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(ManagementObjectSearcher).Assembly.Location), "NTLogEvent.xml")
         If Not IO.File.Exists(strFile) Then
             Return found
         End If
