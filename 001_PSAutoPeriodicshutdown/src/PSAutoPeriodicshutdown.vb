@@ -28,7 +28,10 @@ Public Class PSAutoPeriodicshutdown
     End Sub
 
     Private Sub tmrCheck_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles tmrCheck.Elapsed
+        ' Held while a check runs: a slow mail server must not let a second check restart again.
+        tmrCheck.Stop()
         CheckRestart()
+        tmrCheck.Start()
     End Sub
 
     ''' <summary>
