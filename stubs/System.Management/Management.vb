@@ -1,7 +1,7 @@
 ' Stand-in for the framework's System.Management (WMI), whose Mono build throws
 ' NotImplementedException. It holds only what SendEMail calls, and answers a Win32_NTLogEvent
-' query from NTLogEvent.xml beside the program (and this library): one row an event, with Logfile, Type,
-' TimeGenerated (DMTF), SourceName, CategoryString, EventCode, Message and User.
+' query from NTLogEvent.xml beside the program and this library: one row an event, with Logfile,
+' Type, TimeGenerated (DMTF), SourceName, CategoryString, EventCode, Message and User.
 
 ''' <summary>
 ''' Runs a "SELECT * FROM Win32_NTLogEvent" query, keeping the events whose Logfile and Type are
