@@ -36,14 +36,14 @@ Public Class ServiceTests
     End Sub
 
     ''' <summary>
-    ''' The event list that the System.Management stand-in reads: System errors given as
-    ''' (time, message); a message of Nothing leaves out Message, CategoryString and User.
+    ''' The event list that the System.Management stand-in reads: errors given as
+    ''' (time, message, log); a message of Nothing leaves out Message, CategoryString and User.
     ''' </summary>
-    Private Sub Events(ByVal ParamArray list() As Tuple(Of Date, String))
+    Private Sub Events(ByVal ParamArray list() As Tuple(Of Date, String, String))
         Dim doc = <Events/>
         For Each e In list
             Dim offset As Double = TimeZoneInfo.Local.GetUtcOffset(e.Item1).TotalMinutes
-            Dim item = <Event><Logfile>System</Logfile><Type>Error</Type>
+            Dim item = <Event><Logfile><%= e.Item3 %></Logfile><Type>Error</Type>
                            <TimeGenerated><%= e.Item1.ToString("yyyyMMddHHmmss.ffffff") & offset.ToString("+000;-000") %></TimeGenerated>
                            <SourceName>Disk</SourceName><EventCode>7</EventCode></Event>
             If e.Item2 IsNot Nothing Then item.Add(<Message><%= e.Item2 %></Message>, <CategoryString>Storage</CategoryString>, <User>SYSTEM</User>)
@@ -72,7 +72,8 @@ Public Class ServiceTests
     Public Sub DueRestart_MailsTheNewerEvents_RecordsTheRun_AndRestartsOnce()
         Dim eventLogDate As Date = now.AddHours(-2).AddSeconds(-now.Second)
         Schedule("dailyhours", "10", now.AddDays(-1).AddMinutes(-1), eventLogDate)
-        Events(Tuple.Create(eventLogDate.AddHours(-1), "older event"), Tuple.Create(eventLogDate.AddMinutes(30), "newer event"))
+        Events(Tuple.Create(eventLogDate.AddHours(-1), "older event", "System"), Tuple.Create(eventLogDate.AddMinutes(30), "newer event", "System"),
+               Tuple.Create(eventLogDate.AddMinutes(40), "w3wp's pool stopped", "Application"))
 
         service.CheckRestart()
         service.CheckRestart()
@@ -81,7 +82,9 @@ Public Class ServiceTests
         Assert.Contains("newer event", mail)
         Assert.DoesNotContain("older event", mail)
         Assert.Contains("(1 Events)", mail)
-        Assert.Equal(2, MailsTo(alert).Count)
+        Dim applicationMail As String = Assert.Single(MailsTo(alert).Where(Function(m) Not m.Contains("Events)")))
+        Assert.Contains("<td>Disk</td>", applicationMail)
+        Assert.Contains("<td>w3wps pool stopped</td>", applicationMail)
         Assert.Equal(now.AddMinutes(-1), LastRun())
         Assert.InRange(Saved(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "EventLogEmail.xml"), "EventLogDate"), now, Date.Now)
         Assert.Equal({"shutdown.exe -r -t 0"}, StubCalls())
@@ -114,7 +117,7 @@ Public Class ServiceTests
     Public Sub SendMail_ReportsOnlyEventsAfterTheStoredMinute_WithGapsFilledAndApostrophesRemoved()
         Dim stored As Date = now.AddHours(-1).AddSeconds(-now.Second)
         Schedule("dailyhours", "10", now, stored)
-        Events(Tuple.Create(stored.AddSeconds(42), "same minute"), Tuple.Create(stored.AddMinutes(1), "can't start"), Tuple.Create(stored.AddMinutes(2), CStr(Nothing)))
+        Events(Tuple.Create(stored.AddSeconds(42), "same minute", "System"), Tuple.Create(stored.AddMinutes(1), "can't start", "System"), Tuple.Create(stored.AddMinutes(2), CStr(Nothing), "System"))
 
         Assert.True(SendReport(alert, "localhost"))
 

@@ -64,6 +64,7 @@ Public Class SendEMail
             strText = strText & "<Table Border=1 cellspacing=0>"
             strText = strText & "<tr>"
             strText = strText & "<td>" & "<Font face=" & """" & "tahoma" & """" & " size=" & """" & "1.5" & """" & ">" & "Type" & "</font>" & "</td>"
+
             strText = strText & "<td>" & "<Font face=" & """" & "tahoma" & """" & " size=" & """" & "1.5" & """" & ">" & "Date" & "</font>" & "</td>"
             strText = strText & "<td>" & "<Font face=" & """" & "tahoma" & """" & " size=" & """" & "1.5" & """" & ">" & "Time" & "</font>" & "</td>"
             strText = strText & "<td>" & "<Font face=" & """" & "tahoma" & """" & " size=" & """" & "1.5" & """" & ">" & "Source" & "</font>" & "</td>"
@@ -247,7 +248,7 @@ Public Class SendEMail
                                strNtlogevent & vbTab & _
                                UserName & vbTab & _
                                ipaddr
-
+                strText = strText & "<td>" & Replace(xmlLogString, vbTab, "</td><td>") & "</td>"
 
                 strText = strText & "</tr>"
 
