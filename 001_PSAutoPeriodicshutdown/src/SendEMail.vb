@@ -64,7 +64,6 @@ Public Class SendEMail
             strText = strText & "<Table Border=1 cellspacing=0>"
             strText = strText & "<tr>"
             strText = strText & "<td>" & "<Font face=" & """" & "tahoma" & """" & " size=" & """" & "1.5" & """" & ">" & "Type" & "</font>" & "</td>"
-
             strText = strText & "<td>" & "<Font face=" & """" & "tahoma" & """" & " size=" & """" & "1.5" & """" & ">" & "Date" & "</font>" & "</td>"
             strText = strText & "<td>" & "<Font face=" & """" & "tahoma" & """" & " size=" & """" & "1.5" & """" & ">" & "Time" & "</font>" & "</td>"
             strText = strText & "<td>" & "<Font face=" & """" & "tahoma" & """" & " size=" & """" & "1.5" & """" & ">" & "Source" & "</font>" & "</td>"
@@ -249,6 +248,7 @@ Public Class SendEMail
                                UserName & vbTab & _
                                ipaddr
                 strText = strText & "<td>" & Replace(xmlLogString, vbTab, "</td><td>") & "</td>"
+
 
                 strText = strText & "</tr>"
 
