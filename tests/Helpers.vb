@@ -11,6 +11,7 @@ Module Helpers
     ''' </summary>
     Public Sub Reset()
         If IO.Directory.Exists(SettingsFolder) Then IO.Directory.Delete(SettingsFolder, True)
+        IO.File.Delete(SettingsFolder)
         IO.File.Delete(StubLog)
         Environment.SetEnvironmentVariable("STUB_LOG", StubLog)
         Dim stubs As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs"))

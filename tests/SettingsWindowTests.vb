@@ -3,6 +3,7 @@ Public Class SettingsWindowTests
 
     Private ReadOnly window As New Reboot.frmSettings()
     Private ReadOnly alert As String = "alert" & Guid.NewGuid().ToString("N").Substring(0, 8) & "@example.com"
+    Private ReadOnly culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
 
     Public Sub New()
         Reset()
@@ -10,6 +11,7 @@ Public Class SettingsWindowTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         window.Dispose()
+        Threading.Thread.CurrentThread.CurrentCulture = culture
     End Sub
 
     ''' <summary>
@@ -69,7 +71,7 @@ Public Class SettingsWindowTests
     End Sub
 
     <Theory>
-    <InlineData("optdaily;cmbdhours=10;cmbdminutes=30", -1, 10, 30)>
+    <InlineData("optdaily;cmbdhours=00;cmbdminutes=01", 0, 0, 1)>
     <InlineData("optweekly;cmbwdays={yesterday};cmbwhours=03;cmbwminutes=15", -1, 3, 15)>
     <InlineData("optmonthly;cmbmdays=01;cmbmhours=00;cmbmminutes=05", 0, 0, 5)>
     Public Sub Save_WritesTheSettingsTheLastRunAndTheEventLogDate(ByVal fields As String, ByVal days As Integer, ByVal hours As Integer, ByVal minutes As Integer)
@@ -77,7 +79,8 @@ Public Class SettingsWindowTests
         Dim boxes = Press(window, "btnsave", DialogResult.No)
 
         Assert.Equal({"Settings updated. Please click Yes to restart your machine now or No to restart later."}, boxes)
-        Dim expected As Date = If(days = 0, New Date(Today.Year, Today.Month, 1), Today.AddDays(days)).AddHours(hours).AddMinutes(minutes)
+        Dim expected As Date = If(fields.StartsWith("optmonthly"), New Date(Today.Year, Today.Month, 1), Today.AddDays(days)).AddHours(hours).AddMinutes(minutes)
+        If expected > Date.Now Then expected = expected.AddDays(-1)
         Assert.Equal(expected, CDate(Saved("LastRun.xml")("LastRun")))
         Assert.Equal(expected, SavedEventLogDate())
         Dim settings As DataRow = Saved("Settings.xml")
@@ -134,28 +137,42 @@ Public Class SettingsWindowTests
     End Sub
 
     <Theory>
-    <InlineData(-1, 3)>
-    <InlineData(1, 3)>
-    <InlineData(0, 0)>
-    <InlineData(0, 23)>
-    Public Sub WeeklyLastRun_IsTheLatestChosenDayBeforeTheNextHour(ByVal dayFromToday As Integer, ByVal hours As Integer)
+    <InlineData(-1, 3, "")>
+    <InlineData(1, 3, "")>
+    <InlineData(0, 0, "")>
+    <InlineData(0, 23, "")>
+    <InlineData(0, 0, "de-DE")>
+    Public Sub WeeklyLastRun_IsTheLatestChosenDayNotAfterNow(ByVal dayFromToday As Integer, ByVal hours As Integer, ByVal cultureName As String)
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(cultureName)
         Dim day As Date = Today.AddDays(dayFromToday)
         Open("optweekly", "cmbwdays=" & day.DayOfWeek.ToString, "cmbwhours=" & hours.ToString("00"), "cmbwminutes=00")
         Dim expected As Date = Today.AddDays(-((Today.DayOfWeek - day.DayOfWeek + 7) Mod 7)).AddHours(hours)
-        If DateDiff(DateInterval.Hour, Date.Now, expected) > 0 Then expected = expected.AddDays(-7)
+        If DateDiff(DateInterval.Minute, Date.Now, expected) > 0 Then expected = expected.AddDays(-7)
         Press(window, "btnsave", DialogResult.No)
         Assert.Equal(expected, CDate(Saved("LastRun.xml")("LastRun")))
     End Sub
 
     <Theory>
-    <InlineData("01", 0)>
-    <InlineData("28", 23)>
-    Public Sub MonthlyLastRun_IsLastMonthsDayUntilThisMonthsIsWithinAnHour(ByVal day As String, ByVal hours As Integer)
+    <InlineData("01", 0, "")>
+    <InlineData("28", 23, "")>
+    <InlineData("13", 0, "en-GB")>
+    Public Sub MonthlyLastRun_IsLastMonthsDayUntilThisMonthsHasCome(ByVal day As String, ByVal hours As Integer, ByVal cultureName As String)
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(cultureName)
         Open("optmonthly", "cmbmdays=" & day, "cmbmhours=" & hours.ToString("00"), "cmbmminutes=00")
         Dim expected As New Date(Today.Year, Today.Month, CInt(day), hours, 0, 0)
-        If DateDiff(DateInterval.Hour, expected, Date.Now) < -1 Then expected = expected.AddMonths(-1)
+        If DateDiff(DateInterval.Minute, expected, Date.Now) < 0 Then expected = expected.AddMonths(-1)
         Press(window, "btnsave", DialogResult.No)
         Assert.Equal(expected, CDate(Saved("LastRun.xml")("LastRun")))
+    End Sub
+
+    <Fact>
+    Public Sub Save_ThatFails_ShowsTheError()
+        ' A file stands where the settings folder belongs.
+        IO.File.WriteAllText(SettingsFolder, "")
+        Open("cmbdhours=10", "cmbdminutes=30")
+        Dim boxes = Press(window, "btnsave")
+        Assert.Single(boxes)
+        Assert.NotEqual("Settings updated. Please click Yes to restart your machine now or No to restart later.", boxes(0))
     End Sub
 
     <Fact>

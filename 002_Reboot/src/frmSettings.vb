@@ -113,8 +113,8 @@ Public Class frmSettings
             dtLastRun = New DataTable
             dtLastEventLog = New DataTable
             If optdaily.Checked = True Then
-                ' The daily last run is yesterday at the chosen time. It is built before
-                ' validation, but nothing is saved if a check below exits.
+                ' The daily last run is yesterday at the chosen time, today once that has passed. It
+                ' is built before validation, but nothing is saved if a check below exits.
                 lastrun = Today.AddDays(-1) + " " + cmbdhours.Text + ":" + cmbdminutes.Text + ":00 " + cmbdam.Text
                 LastEventLog = Today.AddDays(-1) + " " + cmbdhours.Text + ":" + cmbdminutes.Text + ":00 " + cmbdam.Text
                 If cmbdhours.Text = "" Then
@@ -142,6 +142,11 @@ Public Class frmSettings
                         cmbdam.Focus()
                         Exit Sub
                     End If
+                End If
+                ' A time already past today makes today the last run, as for the weekly day.
+                If DateDiff(DateInterval.Minute, CDate(lastrun).AddDays(1), Date.Now) >= 0 Then
+                    lastrun = CDate(lastrun).AddDays(1)
+                    LastEventLog = lastrun
                 End If
             End If
             If optweekly.Checked = True Then
@@ -175,9 +180,9 @@ Public Class frmSettings
                 End If
                 ''''''''''' Calculate the weekly automatic restart '''''''
                 For intDayVal = 0 To 6
-                    ' Finds today's number by comparing names with the current culture's long day
-                    ' name. If no name matches, val_today stays 0.
-                    If WeekDay(intDayVal, 1).ToLower = Format(Today, "dddd").ToString.Trim.ToLower Then
+                    ' Finds today's number by comparing names with today's English day name, as
+                    ' the table holds, whatever the current culture.
+                    If WeekDay(intDayVal, 1).ToLower = Today.DayOfWeek.ToString.Trim.ToLower Then
                         val_today = Val(WeekDay(intDayVal, 0))
                         Exit For
                     End If
@@ -202,11 +207,11 @@ Public Class frmSettings
                     lastrun = datselected + " " + cmbwhours.Text + ":" + cmbwminutes.Text + ":00 " + cmbwam.Text
                     LastEventLog = datselected + " " + cmbwhours.Text + ":" + cmbwminutes.Text + ":00 " + cmbwam.Text
                 ElseIf intDayDiff = 0 Then
-                    ' Same weekday as today. If today's slot is not ahead of now by whole hours
+                    ' Same weekday as today. If today's slot is not ahead of now by whole minutes
                     ' (diff <= 0), today counts as the last run. Otherwise the last run is the
                     ' same day last week.
                     Dim strtempdate As Date = Date.Now.Date + " " + cmbwhours.Text + ":" + cmbwminutes.Text + ":00 " + cmbwam.Text
-                    Dim diff As Integer = DateDiff(DateInterval.Hour, Date.Now, strtempdate)
+                    Dim diff As Integer = DateDiff(DateInterval.Minute, Date.Now, strtempdate)
                     If diff <= 0 Then
                         lastrun = Date.Now.Date + " " + cmbwhours.Text + ":" + cmbwminutes.Text + ":00 " + cmbwam.Text
                         LastEventLog = Date.Now.Date + " " + cmbwhours.Text + ":" + cmbwminutes.Text + ":00 " + cmbwam.Text
@@ -241,17 +246,16 @@ Public Class frmSettings
                         Exit Sub
                     End If
                 End If
-                ' The string is built as month/day/year and parsed by CDate under the current
-                ' culture. The day list only goes up to 28, so every month has that day and
-                ' AddMonths(-1) keeps it.
+                ' The date is written and parsed by CDate under the current culture. The day list
+                ' only goes up to 28, so every month has that day and AddMonths(-1) keeps it.
                 Dim Currentmonth As Integer = Today.Month
                 Dim Currentyear As Integer = Today.Year
-                Dim strtempdate As String = Currentmonth.ToString.Trim + "/" + cmbmdays.Text.ToString.Trim + "/" + Currentyear.ToString.Trim + " " + cmbmhours.Text + ":" + cmbmminutes.Text + ":00"
-                Dim diff As Integer = DateDiff(DateInterval.Hour, CDate(strtempdate), Date.Now)
+                Dim strtempdate As String = DateSerial(Currentyear, Currentmonth, Val(cmbmdays.Text)) + " " + cmbmhours.Text + ":" + cmbmminutes.Text + ":00"
+                Dim diff As Integer = DateDiff(DateInterval.Minute, CDate(strtempdate), Date.Now)
                 ' Example: today is 10 March. Day 05 gives a positive diff, so the last run is 5
                 ' March. Day 15 gives a large negative diff, so the last run is 15 February. A
-                ' diff of -1 still counts a slot just ahead as this month's run.
-                If diff >= -1 Then
+                ' slot still ahead, even by a minute, is this month's next run.
+                If diff >= 0 Then
                     lastrun = strtempdate
                     LastEventLog = strtempdate
                 Else
@@ -264,14 +268,16 @@ Public Class frmSettings
             Call assignvalues()
             ' An empty string from Update means the save succeeded. Any other text is the error to
             ' show. The restart prompt only appears after a successful save.
-            If objSettings.Update = "" Then
+            Dim strUpdate As String = objSettings.Update
+            If strUpdate = "" Then
                 Startservice()
             Else
-                MessageBox.Show(objSettings.Update, "Auto Periodic Restart", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(strUpdate, "Auto Periodic Restart", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
             Cursor.Current = Cursors.Default
         Catch ex As Exception
-
+            Cursor.Current = Cursors.Default
+            MessageBox.Show(ex.Message, "Auto Periodic Restart", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
     Private Function ValidInput() As Boolean
