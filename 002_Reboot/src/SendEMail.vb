@@ -6,9 +6,9 @@ Public Class SendEMail
     ''' </summary>
     Public Function sendMail(ByVal fromaddress As String, ByVal strSubject As String, ByVal strBody As String, ByVal toaddress As String, ByVal CC As String, ByVal BCC As String, ByVal SMTPserver As String, ByVal SMTPuser As String, ByVal SMTPpassword As String) As String
 
+        Dim Message As New System.Net.Mail.MailMessage()
         Try
 
-            Dim Message As New System.Net.Mail.MailMessage()
             Dim strMessage As String = String.Empty
             strMessage = strMessage & "<html><head>"
             strMessage = strMessage & "<title></title>"
@@ -33,9 +33,10 @@ Public Class SendEMail
                 Message.Body = strMessage
                 Message.IsBodyHtml = True
 
-                Dim SMTP As New System.Net.Mail.SmtpClient(SMTPserver)
-                SMTP.Credentials = New Net.NetworkCredential(SMTPuser, SMTPpassword)
-                SMTP.Send(Message)
+                Using SMTP As New System.Net.Mail.SmtpClient(SMTPserver)
+                    SMTP.Credentials = New Net.NetworkCredential(SMTPuser, SMTPpassword)
+                    SMTP.Send(Message)
+                End Using
 
             Else
                 Error_Handler_File("email Class", "Please enter necessary information to send Email")
@@ -48,6 +49,8 @@ Public Class SendEMail
         Catch ex As Exception
             Error_Handler_File("email Class", ex.Message)
             Return ex.Message
+        Finally
+            Message.Dispose()
         End Try
 
     End Function
