@@ -153,9 +153,11 @@ Public Class SendEMail
                 Dim SmtpMail As SmtpClient
                 'Set SMTP mail transport
                 SmtpMail = New SmtpClient(SMTPserver)
-                ' Credentials are always set, even when the user and password are empty.
-                SmtpMail.Credentials = New Net.NetworkCredential(SMTPuser, SMTPpassword)
-                SmtpMail.Send(objMailMessage)
+                Using SmtpMail
+                    ' Credentials are always set, even when the user and password are empty.
+                    SmtpMail.Credentials = New Net.NetworkCredential(SMTPuser, SMTPpassword)
+                    SmtpMail.Send(objMailMessage)
+                End Using
             End If
 
             fromaddress = String.Empty
@@ -165,6 +167,7 @@ Public Class SendEMail
             Error_Handler_File("email Class", ex.Message)
             Return False
         Finally
+            objMailMessage.Dispose()
             objMailMessage = Nothing
         End Try
     End Function
@@ -182,8 +185,8 @@ Public Class SendEMail
     Dim Xw As Xml.XmlWriter
 
     ''' <summary>
-    ''' Walks Application-log errors and warnings and emails an HTML body. There is no Return
-    ''' statement, so the result is always False.
+    ''' Walks Application-log errors and warnings and emails an HTML body. Returns False only when
+    ''' an exception is caught and logged.
     ''' </summary>
     Public Function UdpEventLogDate(ByVal fromaddress As String, ByVal strSubject As String, ByVal strBody As String _
                              , ByVal toaddress As String, ByVal CC As String, ByVal BCC As String _
@@ -275,16 +278,21 @@ Public Class SendEMail
                 Dim SmtpMail As SmtpClient
                 'Set SMTP mail transport
                 SmtpMail = New SmtpClient(SMTPserver)
-                SmtpMail.Credentials = New Net.NetworkCredential(SMTPuser, SMTPpassword)
-                SmtpMail.Send(objMailMessage)
+                Using SmtpMail
+                    SmtpMail.Credentials = New Net.NetworkCredential(SMTPuser, SMTPpassword)
+                    SmtpMail.Send(objMailMessage)
+                End Using
             End If
 
             ds.Dispose()
+            Return True
 
         Catch ex1 As Management.ManagementException
             Error_Handler_File("applicationevent", ex1.ToString)
         Catch ex As Exception
             Error_Handler_File("applicationevent", ex.ToString)
+        Finally
+            objMailMessage.Dispose()
         End Try
 
     End Function
