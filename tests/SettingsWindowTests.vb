@@ -72,6 +72,7 @@ Public Class SettingsWindowTests
 
     <Theory>
     <InlineData("optdaily;cmbdhours=00;cmbdminutes=01", 0, 0, 1)>
+    <InlineData("optdaily;cmbdhours=23;cmbdminutes=59", 0, 23, 59)>
     <InlineData("optweekly;cmbwdays={yesterday};cmbwhours=03;cmbwminutes=15", -1, 3, 15)>
     <InlineData("optmonthly;cmbmdays=01;cmbmhours=00;cmbmminutes=05", 0, 0, 5)>
     Public Sub Save_WritesTheSettingsTheLastRunAndTheEventLogDate(ByVal fields As String, ByVal days As Integer, ByVal hours As Integer, ByVal minutes As Integer)
