@@ -144,9 +144,10 @@ Public Class frmSettings
                     End If
                 End If
                 ' A time already past today makes today the last run, as for the weekly day.
-                If DateDiff(DateInterval.Minute, CDate(lastrun).AddDays(1), Date.Now) >= 0 Then
-                    lastrun = CDate(lastrun).AddDays(1)
-                    LastEventLog = lastrun
+                Dim dttoday As Date = CDate(lastrun).AddDays(1)
+                If DateDiff(DateInterval.Minute, dttoday, Date.Now) >= 0 Then
+                    lastrun = dttoday
+                    LastEventLog = dttoday
                 End If
             End If
             If optweekly.Checked = True Then
@@ -182,7 +183,7 @@ Public Class frmSettings
                 For intDayVal = 0 To 6
                     ' Finds today's number by comparing names with today's English day name, as
                     ' the table holds, whatever the current culture.
-                    If WeekDay(intDayVal, 1).ToLower = Today.DayOfWeek.ToString.Trim.ToLower Then
+                    If WeekDay(intDayVal, 1).ToLower = Today.DayOfWeek.ToString.ToLower Then
                         val_today = Val(WeekDay(intDayVal, 0))
                         Exit For
                     End If
