@@ -150,10 +150,8 @@ Public Class SendEMail
                 ' SMTP's limit of 1000 characters.
                 objMailMessage.BodyEncoding = System.Text.Encoding.UTF8
 
-                Dim SmtpMail As SmtpClient
                 'Set SMTP mail transport
-                SmtpMail = New SmtpClient(SMTPserver)
-                Using SmtpMail
+                Using SmtpMail As New SmtpClient(SMTPserver)
                     ' Credentials are always set, even when the user and password are empty.
                     SmtpMail.Credentials = New Net.NetworkCredential(SMTPuser, SMTPpassword)
                     SmtpMail.Send(objMailMessage)
@@ -275,10 +273,8 @@ Public Class SendEMail
                 objMailMessage.IsBodyHtml = True
                 objMailMessage.BodyEncoding = System.Text.Encoding.UTF8
 
-                Dim SmtpMail As SmtpClient
                 'Set SMTP mail transport
-                SmtpMail = New SmtpClient(SMTPserver)
-                Using SmtpMail
+                Using SmtpMail As New SmtpClient(SMTPserver)
                     SmtpMail.Credentials = New Net.NetworkCredential(SMTPuser, SMTPpassword)
                     SmtpMail.Send(objMailMessage)
                 End Using
