@@ -116,7 +116,7 @@ Public Class SendEMail
                     "<td>" & "<Font face=" & """" & "tahoma" & """" & " size=" & """" & "1.5" & """" & ">" & objMgmt("SourceName").ToString & "</Font>" & "</td>" & _
                     "<td>" & "<Font face=" & """" & "tahoma" & """" & " size=" & """" & "1.5" & """" & ">" & strCategory & "</font>" & "</td>" & _
                     "<td>" & "<Font face=" & """" & "tahoma" & """" & " size=" & """" & "1.5" & """" & ">" & objMgmt("EventCode").ToString & "</td>" & _
-                    "<td>" & "<Font face=" & """" & "tahoma" & """" & " size=" & """" & "1.5" & """" & ">" & strNtlogevent.ToString.Trim & "</font>" & "</td>"
+                    "<td>" & "<Font face=" & """" & "tahoma" & """" & " size=" & """" & "1.5" & """" & ">" & strNtlogevent.Trim & "</font>" & "</td>"
 
                     strText = strText & stringVBcrLf & "</tr>"
 
@@ -204,7 +204,6 @@ Public Class SendEMail
 
             End If
 
-            Dim ds As New System.Data.DataSet
             Dim strText As String
             strText = String.Empty
             strText = strText & "<html><head>"
@@ -280,7 +279,6 @@ Public Class SendEMail
                 End Using
             End If
 
-            ds.Dispose()
             Return True
 
         Catch ex1 As Management.ManagementException

@@ -35,7 +35,7 @@ Public Class frmSettings
         ' filled from objSettings; otherwise only the machine name is shown.
         If objSettings.View = "" Then
             txtservername.Text = objSettings.Servername
-            If txtservername.Text.ToString().Trim = "" Then
+            If txtservername.Text.Trim = "" Then
                 txtservername.Text = My.Computer.Name
             End If
             txtalert.Text = objSettings.Alerttoemail
