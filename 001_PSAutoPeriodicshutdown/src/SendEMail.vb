@@ -110,7 +110,7 @@ Public Class SendEMail
 
                     ' Column order must match the header row: type, date, time, source, category,
                     ' event code, description.
-                    Dim stringVBcrLf As String = "<td>" & "<Font face=" & """" & "tahoma" & """" & " size=" & """" & "1.5" & """" & ">" & objMgmt("type").ToString & "<Font>" & "</td>" & _
+                    Dim strEventRow As String = "<td>" & "<Font face=" & """" & "tahoma" & """" & " size=" & """" & "1.5" & """" & ">" & objMgmt("type").ToString & "<Font>" & "</td>" & _
                     "<td>" & "<Font face=" & """" & "tahoma" & """" & " size=" & """" & "1.5" & """" & ">" & CStr(ManagementDateTimeConverter.ToDateTime(objMgmt("TimeGenerated").ToString).Date) & "</Font>" & "</td>" & _
                     "<td>" & "<Font face=" & """" & "tahoma" & """" & " size=" & """" & "1.5" & """" & ">" & ManagementDateTimeConverter.ToDateTime(CStr(objMgmt("TimeGenerated"))).ToShortTimeString() & "</Font>" & "</td>" & _
                     "<td>" & "<Font face=" & """" & "tahoma" & """" & " size=" & """" & "1.5" & """" & ">" & objMgmt("SourceName").ToString & "</Font>" & "</td>" & _
@@ -118,7 +118,7 @@ Public Class SendEMail
                     "<td>" & "<Font face=" & """" & "tahoma" & """" & " size=" & """" & "1.5" & """" & ">" & objMgmt("EventCode").ToString & "</td>" & _
                     "<td>" & "<Font face=" & """" & "tahoma" & """" & " size=" & """" & "1.5" & """" & ">" & strNtlogevent.Trim & "</font>" & "</td>"
 
-                    strText = strText & stringVBcrLf & "</tr>"
+                    strText = strText & strEventRow & "</tr>"
 
                 End If
 
@@ -221,7 +221,7 @@ Public Class SendEMail
             Dim ManagementLogreader As New System.Management.ManagementObjectSearcher("SELECT * FROM Win32_NTLogEvent where logfile='Application'and (type='error'or type='warning')")
             For Each objMgmt In ManagementLogreader.Get
 
-                Dim strCategory, strNtlogevent, UserName, xmlLogString As String
+                Dim strCategory, strNtlogevent, UserName, strLogFields As String
 
                 strCategory = Microsoft.VisualBasic.IIf(objMgmt("CategoryString") = "", "None", objMgmt("CategoryString"))
 
@@ -239,7 +239,7 @@ Public Class SendEMail
                 strText = strText & "<tr>"
                 ' Tab-separated fields in this order: type, date, short time, source, category,
                 ' event code, message, user, host address.
-                xmlLogString = objMgmt("type").ToString & "" & vbTab & CStr(ManagementDateTimeConverter.ToDateTime((objMgmt("TimeGenerated").ToString())).Date) & vbTab & _
+                strLogFields = objMgmt("type").ToString & "" & vbTab & CStr(ManagementDateTimeConverter.ToDateTime((objMgmt("TimeGenerated").ToString())).Date) & vbTab & _
                                ManagementDateTimeConverter.ToDateTime(CStr(objMgmt("TimeGenerated"))).ToShortTimeString() & vbTab & _
                                objMgmt("SourceName").ToString & vbTab & _
                                strCategory & vbTab & _
@@ -247,7 +247,7 @@ Public Class SendEMail
                                strNtlogevent & vbTab & _
                                UserName & vbTab & _
                                ipaddr
-                strText = strText & "<td>" & Replace(xmlLogString, vbTab, "</td><td>") & "</td>"
+                strText = strText & "<td>" & Replace(strLogFields, vbTab, "</td><td>") & "</td>"
 
 
                 strText = strText & "</tr>"
